@@ -253,4 +253,141 @@ Public Class UnlockPinEntity
     End Property
 #End Region
 End Class
+''' <summary>
+''' The signed-on user that travels with each request.
+''' </summary>
+<DataContract()> _
+Public Class SecurityAuthorization
+    Implements System.Runtime.Serialization.IExtensibleDataObject
+
+    <DataMember()> _
+    Public Property FSCPrincipalId As String
+#Region "IExtensibleDataObject Members"
+
+    Private extensionDataField As System.Runtime.Serialization.ExtensionDataObject
+
+    Public Property ExtensionData() As System.Runtime.Serialization.ExtensionDataObject Implements System.Runtime.Serialization.IExtensibleDataObject.ExtensionData
+        Get
+            Return extensionDataField
+        End Get
+        Set(ByVal value As System.Runtime.Serialization.ExtensionDataObject)
+            extensionDataField = value
+        End Set
+    End Property
+#End Region
+End Class
+''' <summary>
+''' A household benefit account (EBA) at the host.
+''' </summary>
+<DataContract()> _
+Public Class Household
+    Implements System.Runtime.Serialization.IExtensibleDataObject
+
+    <DataMember()> _
+    Public Property HouseholdID As String
+#Region "IExtensibleDataObject Members"
+
+    Private extensionDataField As System.Runtime.Serialization.ExtensionDataObject
+
+    Public Property ExtensionData() As System.Runtime.Serialization.ExtensionDataObject Implements System.Runtime.Serialization.IExtensibleDataObject.ExtensionData
+        Get
+            Return extensionDataField
+        End Get
+        Set(ByVal value As System.Runtime.Serialization.ExtensionDataObject)
+            extensionDataField = value
+        End Set
+    End Property
+#End Region
+End Class
+''' <summary>
+''' The person who holds a card.
+''' </summary>
+<DataContract()> _
+Public Class CardholderPerson
+    Implements System.Runtime.Serialization.IExtensibleDataObject
+
+    <DataMember()> _
+    Public Property FirstName As String
+    <DataMember()> _
+    Public Property LastName As String
+    <DataMember()> _
+    Public Property MiddleName As String
+#Region "IExtensibleDataObject Members"
+
+    Private extensionDataField As System.Runtime.Serialization.ExtensionDataObject
+
+    Public Property ExtensionData() As System.Runtime.Serialization.ExtensionDataObject Implements System.Runtime.Serialization.IExtensibleDataObject.ExtensionData
+        Get
+            Return extensionDataField
+        End Get
+        Set(ByVal value As System.Runtime.Serialization.ExtensionDataObject)
+            extensionDataField = value
+        End Set
+    End Property
+#End Region
+End Class
+''' <summary>
+''' One card of a household, as GetCardHoldersCards finds it.
+''' </summary>
+<DataContract()> _
+Public Class CardholderSearchResult
+    Implements System.Runtime.Serialization.IExtensibleDataObject
+
+    <DataMember()> _
+    Public Property CardHolder As CardholderPerson
+    <DataMember()> _
+    Public Property CardStatusCode As String
+    <DataMember()> _
+    Public Property CardStatusDate As DateTime
+    <DataMember()> _
+    Public Property CardholderTypeCode As String
+    <DataMember()> _
+    Public Property HouseholdID As String
+    <DataMember()> _
+    Public Property eWICCardNumber As String
+#Region "IExtensibleDataObject Members"
+
+    Private extensionDataField As System.Runtime.Serialization.ExtensionDataObject
+
+    Public Property ExtensionData() As System.Runtime.Serialization.ExtensionDataObject Implements System.Runtime.Serialization.IExtensibleDataObject.ExtensionData
+        Get
+            Return extensionDataField
+        End Get
+        Set(ByVal value As System.Runtime.Serialization.ExtensionDataObject)
+            extensionDataField = value
+        End Set
+    End Property
+#End Region
+End Class
+''' <summary>
+''' The balance of one benefit category and subcategory over a period.
+''' </summary>
+<DataContract()> _
+Public Class BenefitBalance
+    Implements System.Runtime.Serialization.IExtensibleDataObject
+
+    <DataMember()> _
+    Public Property BenefitEndDate As DateTime
+    <DataMember()> _
+    Public Property BenefitQuantity As Decimal
+    <DataMember()> _
+    Public Property BenefitStartDate As DateTime
+    <DataMember()> _
+    Public Property CategoryCode As String
+    <DataMember()> _
+    Public Property SubCategoryCode As String
+#Region "IExtensibleDataObject Members"
+
+    Private extensionDataField As System.Runtime.Serialization.ExtensionDataObject
+
+    Public Property ExtensionData() As System.Runtime.Serialization.ExtensionDataObject Implements System.Runtime.Serialization.IExtensibleDataObject.ExtensionData
+        Get
+            Return extensionDataField
+        End Get
+        Set(ByVal value As System.Runtime.Serialization.ExtensionDataObject)
+            extensionDataField = value
+        End Set
+    End Property
+#End Region
+End Class
 End Namespace
