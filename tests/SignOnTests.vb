@@ -7,6 +7,10 @@ Imports TALMEBEX.LorreNia
 
 Public Class SignOnTests
 
+    Private Shared Function LoadModule(ByVal connected As Boolean) As ILorreNia
+        Return Shell.LoadModule(connected, "clerk", "secret").Services.Get(Of ILorreNia)(True)
+    End Function
+
     Private Shared Function Log(ByVal host As ServiceHost) As List(Of String)
         Return CType(host.SingletonInstance, EBTHostService).Requests
     End Function
@@ -14,7 +18,7 @@ Public Class SignOnTests
     <Fact>
     Public Sub SignOnGivesTokenAndOnlyThatTokenSignsOff()
         Using host As ServiceHost = EBTHostService.Open("clerk:secret")
-            Dim service As ILorreNia = Shell.LoadModule(True, "clerk", "secret").Services.Get(Of ILorreNia)(True)
+            Dim service As ILorreNia = LoadModule(True)
 
             Dim response = service.SignOn("clerk", "secret")
 
@@ -31,7 +35,7 @@ Public Class SignOnTests
     <Fact>
     Public Sub WrongPasswordBecomesPlainExceptionWithJoinedMessageAndErrorID()
         Using host As ServiceHost = EBTHostService.Open("clerk:secret")
-            Dim service As ILorreNia = Shell.LoadModule(True, "clerk", "secret").Services.Get(Of ILorreNia)(True)
+            Dim service As ILorreNia = LoadModule(True)
 
             Dim ex As Exception = Assert.Throws(Of Exception)(Function() service.SignOn("clerk", "wrong"))
 
@@ -43,7 +47,7 @@ Public Class SignOnTests
     <Fact>
     Public Sub NotConnectedSendsToTheLocalEndpointWithFlag2()
         Using host As ServiceHost = EBTHostService.Open("clerk:secret")
-            Dim service As ILorreNia = Shell.LoadModule(False, "clerk", "secret").Services.Get(Of ILorreNia)(True)
+            Dim service As ILorreNia = LoadModule(False)
 
             service.SignOn("clerk", "secret")
 
@@ -54,7 +58,7 @@ Public Class SignOnTests
     <Fact>
     Public Sub GetSecurityTokenGivesANewToken()
         Using host As ServiceHost = EBTHostService.Open("clerk:secret")
-            Dim service As ILorreNia = Shell.LoadModule(True, "clerk", "secret").Services.Get(Of ILorreNia)(True)
+            Dim service As ILorreNia = LoadModule(True)
             Dim signOnToken As String = service.SignOn("clerk", "secret").SecurityToken
 
             Dim response = service.GetSecurityToken()
