@@ -90,6 +90,7 @@ Public Class HouseholdTests
 
         Assert.Equal(2L, _service.ResendMessages(_incfID))
         Assert.Equal(0L, _service.ResendMessages(Guid.NewGuid()))
+        Assert.Contains("session " & _sessionID.ToString(), CType(_host.SingletonInstance, EBTHostService).Requests.FindLast(Function(line) line.StartsWith("Resend")))
     End Sub
 
     <Fact>

@@ -291,15 +291,14 @@ Public Class EBTHostService
 #Region "Messages"
 
     ''' <summary>
-    ''' Sends again the requests logged for the income family. The module sends a fixed session id
-    ''' here, so no session is checked.
+    ''' Sends again the requests logged for the income family; refuses a session the host does not hold.
     ''' </summary>
     Public Function ResendMessagesForIncomeFamily(ByVal sessionId As Guid, ByVal incomeFamilyId As Guid) As Long Implements IObrefenEBTHostService.ResendMessagesForIncomeFamily
         Dim resent As New List(Of String)
         For Each request As KeyValuePair(Of Guid, String) In _familyRequests
             If request.Key = incomeFamilyId Then resent.Add(request.Value)
         Next
-        Log("ResendMessagesForIncomeFamily", sessionId, 0, Guid.Empty)
+        Begin("ResendMessagesForIncomeFamily", sessionId, 0, Guid.Empty)
         For Each line As String In resent
             Console.WriteLine("resent: " & line)
         Next

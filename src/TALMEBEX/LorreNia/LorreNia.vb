@@ -242,6 +242,19 @@ Public Class LorreNia
 
     End Sub
 
+    ''' <summary>
+    ''' Closes a client whose reply has arrived; if closing times out or fails, aborts it instead.
+    ''' </summary>
+    Private Sub CloseProxy(ByVal proxy As ObrefenEBTHostServiceClient)
+        Try
+            proxy.Close()
+        Catch ex As CommunicationException
+            proxy.Abort()
+        Catch ex As TimeoutException
+            proxy.Abort()
+        End Try
+    End Sub
+
 #End Region
 
 #Region "ILorreNia"
@@ -305,10 +318,9 @@ Public Class LorreNia
             ' handler then turns that into a plain Exception.
             response.ServiceMessage = New List(Of String)(proxyResponse.ServiceMessages)
 
-            ' Close sits inside the Try, so a timeout or communication error raised while closing
-            ' is handled like a failed call. The whole request is then sent again even though a
-            ' response was already mapped.
-            proxy.Close()
+            ' The response is already mapped, so a close that times out or fails only aborts the
+            ' channel and the request is not sent again.
+            CloseProxy(proxy)
 
         Catch ex As TimeoutException
 
@@ -480,7 +492,7 @@ Public Class LorreNia
             response.SecurityToken = proxyResponse.SecurityToken
             response.Result = proxyResponse.result
             response.ServiceMessage = New List(Of String)(proxyResponse.ServiceMessages)
-            proxy.Close()
+            CloseProxy(proxy)
 
         Catch ex As TimeoutException
 
@@ -611,7 +623,7 @@ Public Class LorreNia
             response.SecurityToken = proxyResponse.SecurityToken
             response.Result = proxyResponse.result
             response.ServiceMessage = New List(Of String)(proxyResponse.ServiceMessages)
-            proxy.Close()
+            CloseProxy(proxy)
 
         Catch ex As TimeoutException
 
@@ -745,7 +757,7 @@ Public Class LorreNia
             response.Result = proxyResponse.result
             response.ServiceMessage = New List(Of String)(proxyResponse.ServiceMessages)
 
-            proxy.Close()
+            CloseProxy(proxy)
 
         Catch ex As TimeoutException
 
@@ -884,7 +896,7 @@ Public Class LorreNia
             ' list and a Nothing array throws into the catch-all handler.
             response.Result = New List(Of BenefitBalance)(proxyResponse.result)
             response.ServiceMessage = New List(Of String)(proxyResponse.ServiceMessages)
-            proxy.Close()
+            CloseProxy(proxy)
 
         Catch ex As TimeoutException
 
@@ -1024,7 +1036,7 @@ Public Class LorreNia
             ' Like the balance lookup, a Nothing result array ends up in the catch-all handler.
             response.Result = New List(Of CardholderSearchResult)(proxyResponse.result)
             response.ServiceMessage = New List(Of String)(proxyResponse.ServiceMessages)
-            proxy.Close()
+            CloseProxy(proxy)
 
         Catch ex As TimeoutException
 
@@ -1149,7 +1161,7 @@ Public Class LorreNia
             End If
 
             response = proxy.SignOff(sessionId, securityToken)
-            proxy.Close()
+            CloseProxy(proxy)
 
         Catch ex As TimeoutException
 
@@ -1282,7 +1294,7 @@ Public Class LorreNia
             response.SecurityToken = proxyResponse.SecurityToken
             response.Result = proxyResponse.result
             response.ServiceMessage = New List(Of String)(proxyResponse.ServiceMessages)
-            proxy.Close()
+            CloseProxy(proxy)
 
         Catch ex As TimeoutException
 
@@ -1423,7 +1435,7 @@ Public Class LorreNia
             response.SecurityToken = proxyResponse.SecurityToken
             response.Result = proxyResponse.result
             response.ServiceMessage = New List(Of String)(proxyResponse.ServiceMessages)
-            proxy.Close()
+            CloseProxy(proxy)
 
         Catch ex As TimeoutException
 
@@ -1556,7 +1568,7 @@ Public Class LorreNia
             response.SecurityToken = proxyResponse.SecurityToken
             response.Result = proxyResponse.result
             response.ServiceMessage = New List(Of String)(proxyResponse.ServiceMessages)
-            proxy.Close()
+            CloseProxy(proxy)
 
         Catch ex As TimeoutException
 
@@ -1689,7 +1701,7 @@ Public Class LorreNia
             response.SecurityToken = proxyResponse.SecurityToken
             response.Result = proxyResponse.result
             response.ServiceMessage = New List(Of String)(proxyResponse.ServiceMessages)
-            proxy.Close()
+            CloseProxy(proxy)
 
         Catch ex As TimeoutException
 
@@ -1806,7 +1818,7 @@ Public Class LorreNia
             response.SecurityToken = proxyResponse.SecurityToken
             response.Result = proxyResponse.result
             response.ServiceMessage = New List(Of String)(proxyResponse.ServiceMessages)
-            proxy.Close()
+            CloseProxy(proxy)
 
         Catch ex As TimeoutException
 
@@ -1911,7 +1923,7 @@ Public Class LorreNia
             response.SecurityToken = proxyResponse.SecurityToken
             response.Result = proxyResponse.result
             response.ServiceMessage = New List(Of String)(proxyResponse.ServiceMessages)
-            proxy.Close()
+            CloseProxy(proxy)
 
         Catch ex As TimeoutException
 
@@ -2014,7 +2026,7 @@ Public Class LorreNia
             response.SecurityToken = proxyResponse.SecurityToken
             response.Result = proxyResponse.result
             response.ServiceMessage = New List(Of String)(proxyResponse.ServiceMessages)
-            proxy.Close()
+            CloseProxy(proxy)
 
         Catch ex As TimeoutException
 
@@ -2117,7 +2129,7 @@ Public Class LorreNia
             response.SecurityToken = proxyResponse.SecurityToken
             response.Result = proxyResponse.result
             response.ServiceMessage = New List(Of String)(proxyResponse.ServiceMessages)
-            proxy.Close()
+            CloseProxy(proxy)
 
         Catch ex As TimeoutException
 
@@ -2220,7 +2232,7 @@ Public Class LorreNia
             response.SecurityToken = proxyResponse.SecurityToken
             response.Result = proxyResponse.result
             response.ServiceMessage = New List(Of String)(proxyResponse.ServiceMessages)
-            proxy.Close()
+            CloseProxy(proxy)
 
         Catch ex As TimeoutException
 
@@ -2323,7 +2335,7 @@ Public Class LorreNia
             response.SecurityToken = proxyResponse.SecurityToken
             response.Result = proxyResponse.result
             response.ServiceMessage = New List(Of String)(proxyResponse.ServiceMessages)
-            proxy.Close()
+            CloseProxy(proxy)
 
         Catch ex As TimeoutException
 
@@ -2437,7 +2449,7 @@ Public Class LorreNia
             response.SecurityToken = proxyResponse.SecurityToken
             response.Result = proxyResponse.result
             response.ServiceMessage = New List(Of String)(proxyResponse.ServiceMessages)
-            proxy.Close()
+            CloseProxy(proxy)
 
         Catch ex As TimeoutException
 
@@ -2538,9 +2550,12 @@ Public Class LorreNia
     Public Function ResendMessages(ByVal incomeFamilyId As System.Guid) As Long Implements ILorreNia.ResendMessages
         Dim iCount As Long = 0
 
-        ' This operation uses this fixed id, not the SessionID from the work item. Retries reuse
-        ' it, and there is no re-authentication path.
-        Dim sessionId As Guid = New Guid("02565710-22F4-41E3-961B-72445852E401")
+        ' This operation sends the SessionID from the work item, like the others. There is no
+        ' re-authentication path.
+        Dim sessionId As Guid
+        If Not _workitem Is Nothing AndAlso _workitem.Items.Contains("SessionID") Then
+            sessionId = CType(_workitem.Items.Get("SessionID"), Guid)
+        End If
 
         Dim proxy As ObrefenEBTHostServiceClient
         proxy = New ObrefenEBTHostServiceClient(_endPoint)
@@ -2548,7 +2563,7 @@ Public Class LorreNia
         Try
             ' The count comes from the host as is; zero is passed through unchanged.
             iCount = proxy.ResendMessagesForIncomeFamily(sessionId, incomeFamilyId)
-            proxy.Close()
+            CloseProxy(proxy)
         Catch ex As TimeoutException
 
             If Not proxy Is Nothing Then
