@@ -380,11 +380,6 @@ Public Class LorreNia
                 ' already present while authentication happens.
                 _workitem.RootWorkItem.Items.Add(True, "SetForLoginAgain")
                 _workitem.Services.Get(Of IAuthenticationService)(True).Authenticate()
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
-                If (objColl.Contains("SessionID")) Then
-                    Dim sessionId As Guid = CType(objColl.Get("SessionID"), Guid)
-                End If
                 ' The retried call reads SessionID from the work item again, so it sends whatever
                 ' id Authenticate left there. These re-authentication passes are not counted by
                 ' _timesTried.
@@ -531,11 +526,6 @@ Public Class LorreNia
             If ex.Message.Equals("Session does not exist", System.StringComparison.CurrentCultureIgnoreCase) Then
                 _workitem.RootWorkItem.Items.Add(True, "SetForLoginAgain")
                 _workitem.Services.Get(Of IAuthenticationService)(True).Authenticate()
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
-                If (objColl.Contains("SessionID")) Then
-                    Dim sessionId As Guid = CType(objColl.Get("SessionID"), Guid)
-                End If
                 response = AdjustBenefits(incfID, monthlyFoodBenefits, securityObject)
             Else
                 ReThrowException(ex)
@@ -662,11 +652,6 @@ Public Class LorreNia
             If ex.Message.Equals("Session does not exist", System.StringComparison.CurrentCultureIgnoreCase) Then
                 _workitem.RootWorkItem.Items.Add(True, "SetForLoginAgain")
                 _workitem.Services.Get(Of IAuthenticationService)(True).Authenticate()
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
-                If (objColl.Contains("SessionID")) Then
-                    Dim sessionId As Guid = CType(objColl.Get("SessionID"), Guid)
-                End If
                 response = AdjustBenefits(incfID, monthlyFoodBenefit, securityObject)
             Else
                 ReThrowException(ex)
@@ -796,11 +781,6 @@ Public Class LorreNia
             If ex.Message.Equals("Session does not exist", System.StringComparison.CurrentCultureIgnoreCase) Then
                 _workitem.RootWorkItem.Items.Add(True, "SetForLoginAgain")
                 _workitem.Services.Get(Of IAuthenticationService)(True).Authenticate()
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
-                If (objColl.Contains("SessionID")) Then
-                    Dim sessionId As Guid = CType(objColl.Get("SessionID"), Guid)
-                End If
                 response = CreateEBA(incfID, household, securityObject)
             Else
                 ReThrowException(ex)
@@ -935,11 +915,6 @@ Public Class LorreNia
             If ex.Message.Equals("Session does not exist", System.StringComparison.CurrentCultureIgnoreCase) Then
                 _workitem.RootWorkItem.Items.Add(True, "SetForLoginAgain")
                 _workitem.Services.Get(Of IAuthenticationService)(True).Authenticate()
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
-                If (objColl.Contains("SessionID")) Then
-                    Dim sessionId As Guid = CType(objColl.Get("SessionID"), Guid)
-                End If
                 response = GetBenefitBalance(incfID, householdId, eWICCardNumber, searchStartDate, searchEndDate, maximumRequestedCount, securityObject)
             Else
                 ReThrowException(ex)
@@ -1075,11 +1050,6 @@ Public Class LorreNia
             If ex.Message.Equals("Session does not exist", System.StringComparison.CurrentCultureIgnoreCase) Then
                 _workitem.RootWorkItem.Items.Add(True, "SetForLoginAgain")
                 _workitem.Services.Get(Of IAuthenticationService)(True).Authenticate()
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
-                If (objColl.Contains("SessionID")) Then
-                    Dim sessionId As Guid = CType(objColl.Get("SessionID"), Guid)
-                End If
                 response = GetCardHoldersCards(incfID, householdId, eWICCardNUmber, searchStartDate, searchEndDate, cardStatusCode, cardholderTypeCode, maximumRequestedCount, securityObject)
             Else
                 ReThrowException(ex)
@@ -1200,11 +1170,6 @@ Public Class LorreNia
             If ex.Message.Equals("Session does not exist", System.StringComparison.CurrentCultureIgnoreCase) Then
                 _workitem.RootWorkItem.Items.Add(True, "SetForLoginAgain")
                 _workitem.Services.Get(Of IAuthenticationService)(True).Authenticate()
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
-                If (objColl.Contains("SessionID")) Then
-                    Dim sessionId As Guid = CType(objColl.Get("SessionID"), Guid)
-                End If
                 response = SignOff(securityToken)
             Else
                 ReThrowException(ex)
@@ -1333,11 +1298,6 @@ Public Class LorreNia
             If ex.Message.Equals("Session does not exist", System.StringComparison.CurrentCultureIgnoreCase) Then
                 _workitem.RootWorkItem.Items.Add(True, "SetForLoginAgain")
                 _workitem.Services.Get(Of IAuthenticationService)(True).Authenticate()
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
-                If (objColl.Contains("SessionID")) Then
-                    Dim sessionId As Guid = CType(objColl.Get("SessionID"), Guid)
-                End If
                 response = SignOn(userID, password)
             Else
                 ReThrowException(ex)
@@ -1474,11 +1434,6 @@ Public Class LorreNia
             If ex.Message.Equals("Session does not exist", System.StringComparison.CurrentCultureIgnoreCase) Then
                 _workitem.RootWorkItem.Items.Add(True, "SetForLoginAgain")
                 _workitem.Services.Get(Of IAuthenticationService)(True).Authenticate()
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
-                If (objColl.Contains("SessionID")) Then
-                    Dim sessionId As Guid = CType(objColl.Get("SessionID"), Guid)
-                End If
                 response = UpdateCardHolder(incfID, householdId, eWICCardNUmber, cardStatusCode, cardStatusReasonCode, cardStatusDate, replacementWICCardNumber, cardHolderTypeCode, cardHolderPerson, securityObject)
             Else
                 ReThrowException(ex)
@@ -1607,11 +1562,6 @@ Public Class LorreNia
             If ex.Message.Equals("Session does not exist", System.StringComparison.CurrentCultureIgnoreCase) Then
                 _workitem.RootWorkItem.Items.Add(True, "SetForLoginAgain")
                 _workitem.Services.Get(Of IAuthenticationService)(True).Authenticate()
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
-                If (objColl.Contains("SessionID")) Then
-                    Dim sessionId As Guid = CType(objColl.Get("SessionID"), Guid)
-                End If
                 response = UpdateEBA(incfID, houseHold, securityObject)
             Else
                 ReThrowException(ex)
@@ -1740,11 +1690,6 @@ Public Class LorreNia
             If ex.Message.Equals("Session does not exist", System.StringComparison.CurrentCultureIgnoreCase) Then
                 _workitem.RootWorkItem.Items.Add(True, "SetForLoginAgain")
                 _workitem.Services.Get(Of IAuthenticationService)(True).Authenticate()
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
-                If (objColl.Contains("SessionID")) Then
-                    Dim sessionId As Guid = CType(objColl.Get("SessionID"), Guid)
-                End If
                 response = UnlockPIN(incfID, householdId, eWICCardNumber, securityObject)
             Else
                 ReThrowException(ex)
@@ -2488,11 +2433,6 @@ Public Class LorreNia
             If ex.Message.Equals("Session does not exist", System.StringComparison.CurrentCultureIgnoreCase) Then
                 _workitem.RootWorkItem.Items.Add(True, "SetForLoginAgain")
                 _workitem.Services.Get(Of IAuthenticationService)(True).Authenticate()
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
-                If (objColl.Contains("SessionID")) Then
-                    Dim sessionId As Guid = CType(objColl.Get("SessionID"), Guid)
-                End If
                 response = GetSecurityToken()
             Else
                 ReThrowException(ex)
