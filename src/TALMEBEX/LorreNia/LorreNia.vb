@@ -45,7 +45,7 @@ Public Class LorreNia
             _workitem = value
 
             Dim objColl As ManagedObjectCollection(Of Object)
-            objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
+            objColl = _workitem.Items
             Dim isConnected As Object = objColl.Get("Connected")
             ' A Nothing value for Connected converts to False through CBool, which selects the
             ' local endpoint and sends flag 2 to the host.
@@ -298,7 +298,7 @@ Public Class LorreNia
 
             If Not _workitem Is Nothing Then
                 Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
+                objColl = _workitem.Items
                 ' When there is no work item or no SessionID entry, sessionId keeps the default
                 ' Guid value and that is what gets sent. A SessionID entry that is not a Guid
                 ' makes the cast throw into the catch-all handler.
@@ -471,7 +471,7 @@ Public Class LorreNia
 
             If Not _workitem Is Nothing Then
                 Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
+                objColl = _workitem.Items
                 If (objColl.Contains("SessionID")) Then
                     sessionId = CType(objColl.Get("SessionID"), Guid)
                 End If
@@ -599,7 +599,7 @@ Public Class LorreNia
 
             If Not _workitem Is Nothing Then
                 Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
+                objColl = _workitem.Items
                 If (objColl.Contains("SessionID")) Then
                     sessionId = CType(objColl.Get("SessionID"), Guid)
                 End If
@@ -727,7 +727,7 @@ Public Class LorreNia
 
             If Not _workitem Is Nothing Then
                 Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
+                objColl = _workitem.Items
                 If (objColl.Contains("SessionID")) Then
                     sessionId = CType(objColl.Get("SessionID"), Guid)
                 End If
@@ -860,7 +860,7 @@ Public Class LorreNia
 
             If Not _workitem Is Nothing Then
                 Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
+                objColl = _workitem.Items
                 If (objColl.Contains("SessionID")) Then
                     sessionId = CType(objColl.Get("SessionID"), Guid)
                 End If
@@ -996,7 +996,7 @@ Public Class LorreNia
 
             If Not _workitem Is Nothing Then
                 Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
+                objColl = _workitem.Items
                 If (objColl.Contains("SessionID")) Then
                     sessionId = CType(objColl.Get("SessionID"), Guid)
                 End If
@@ -1124,7 +1124,7 @@ Public Class LorreNia
 
             If Not _workitem Is Nothing Then
                 Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
+                objColl = _workitem.Items
                 If (objColl.Contains("SessionID")) Then
                     sessionId = CType(objColl.Get("SessionID"), Guid)
                 End If
@@ -1244,7 +1244,7 @@ Public Class LorreNia
 
             If Not _workitem Is Nothing Then
                 Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
+                objColl = _workitem.Items
                 If (objColl.Contains("SessionID")) Then
                     sessionId = CType(objColl.Get("SessionID"), Guid)
                 End If
@@ -1381,7 +1381,7 @@ Public Class LorreNia
 
             If Not _workitem Is Nothing Then
                 Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
+                objColl = _workitem.Items
                 If (objColl.Contains("SessionID")) Then
                     sessionId = CType(objColl.Get("SessionID"), Guid)
                 End If
@@ -1509,7 +1509,7 @@ Public Class LorreNia
 
             If Not _workitem Is Nothing Then
                 Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
+                objColl = _workitem.Items
                 If (objColl.Contains("SessionID")) Then
                     sessionId = CType(objColl.Get("SessionID"), Guid)
                 End If
@@ -1637,7 +1637,7 @@ Public Class LorreNia
 
             If Not _workitem Is Nothing Then
                 Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
+                objColl = _workitem.Items
                 If (objColl.Contains("SessionID")) Then
                     sessionId = CType(objColl.Get("SessionID"), Guid)
                 End If
@@ -2379,7 +2379,7 @@ Public Class LorreNia
 
             If Not _workitem Is Nothing Then
                 Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = CType(_workitem.Items, ManagedObjectCollection(Of Object))
+                objColl = _workitem.Items
                 If (objColl.Contains("SessionID")) Then
                     sessionId = CType(objColl.Get("SessionID"), Guid)
                 End If
