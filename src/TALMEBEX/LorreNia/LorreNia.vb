@@ -44,9 +44,7 @@ Public Class LorreNia
         Set(ByVal value As WorkItem)
             _workitem = value
 
-            Dim objColl As ManagedObjectCollection(Of Object)
-            objColl = _workitem.Items
-            Dim isConnected As Object = objColl.Get("Connected")
+            Dim isConnected As Object = _workitem.Items.Get("Connected")
             ' A Nothing value for Connected converts to False through CBool, which selects the
             ' local endpoint and sends flag 2 to the host.
             If (CBool(isConnected) = True) Then
@@ -297,13 +295,11 @@ Public Class LorreNia
             End If
 
             If Not _workitem Is Nothing Then
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = _workitem.Items
                 ' When there is no work item or no SessionID entry, sessionId keeps the default
                 ' Guid value and that is what gets sent. A SessionID entry that is not a Guid
                 ' makes the cast throw into the catch-all handler.
-                If (objColl.Contains("SessionID")) Then
-                    sessionId = CType(objColl.Get("SessionID"), Guid)
+                If (_workitem.Items.Contains("SessionID")) Then
+                    sessionId = CType(_workitem.Items.Get("SessionID"), Guid)
                 End If
             End If
 
@@ -470,10 +466,8 @@ Public Class LorreNia
             End If
 
             If Not _workitem Is Nothing Then
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = _workitem.Items
-                If (objColl.Contains("SessionID")) Then
-                    sessionId = CType(objColl.Get("SessionID"), Guid)
+                If (_workitem.Items.Contains("SessionID")) Then
+                    sessionId = CType(_workitem.Items.Get("SessionID"), Guid)
                 End If
             End If
 
@@ -598,10 +592,8 @@ Public Class LorreNia
             End If
 
             If Not _workitem Is Nothing Then
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = _workitem.Items
-                If (objColl.Contains("SessionID")) Then
-                    sessionId = CType(objColl.Get("SessionID"), Guid)
+                If (_workitem.Items.Contains("SessionID")) Then
+                    sessionId = CType(_workitem.Items.Get("SessionID"), Guid)
                 End If
             End If
 
@@ -726,10 +718,8 @@ Public Class LorreNia
             End If
 
             If Not _workitem Is Nothing Then
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = _workitem.Items
-                If (objColl.Contains("SessionID")) Then
-                    sessionId = CType(objColl.Get("SessionID"), Guid)
+                If (_workitem.Items.Contains("SessionID")) Then
+                    sessionId = CType(_workitem.Items.Get("SessionID"), Guid)
                 End If
             End If
 
@@ -859,10 +849,8 @@ Public Class LorreNia
             End If
 
             If Not _workitem Is Nothing Then
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = _workitem.Items
-                If (objColl.Contains("SessionID")) Then
-                    sessionId = CType(objColl.Get("SessionID"), Guid)
+                If (_workitem.Items.Contains("SessionID")) Then
+                    sessionId = CType(_workitem.Items.Get("SessionID"), Guid)
                 End If
             End If
 
@@ -995,10 +983,8 @@ Public Class LorreNia
             End If
 
             If Not _workitem Is Nothing Then
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = _workitem.Items
-                If (objColl.Contains("SessionID")) Then
-                    sessionId = CType(objColl.Get("SessionID"), Guid)
+                If (_workitem.Items.Contains("SessionID")) Then
+                    sessionId = CType(_workitem.Items.Get("SessionID"), Guid)
                 End If
             End If
 
@@ -1123,10 +1109,8 @@ Public Class LorreNia
             End If
 
             If Not _workitem Is Nothing Then
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = _workitem.Items
-                If (objColl.Contains("SessionID")) Then
-                    sessionId = CType(objColl.Get("SessionID"), Guid)
+                If (_workitem.Items.Contains("SessionID")) Then
+                    sessionId = CType(_workitem.Items.Get("SessionID"), Guid)
                 End If
             End If
 
@@ -1243,10 +1227,8 @@ Public Class LorreNia
             End If
 
             If Not _workitem Is Nothing Then
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = _workitem.Items
-                If (objColl.Contains("SessionID")) Then
-                    sessionId = CType(objColl.Get("SessionID"), Guid)
+                If (_workitem.Items.Contains("SessionID")) Then
+                    sessionId = CType(_workitem.Items.Get("SessionID"), Guid)
                 End If
             End If
 
@@ -1380,10 +1362,8 @@ Public Class LorreNia
             End If
 
             If Not _workitem Is Nothing Then
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = _workitem.Items
-                If (objColl.Contains("SessionID")) Then
-                    sessionId = CType(objColl.Get("SessionID"), Guid)
+                If (_workitem.Items.Contains("SessionID")) Then
+                    sessionId = CType(_workitem.Items.Get("SessionID"), Guid)
                 End If
             End If
 
@@ -1508,10 +1488,8 @@ Public Class LorreNia
             End If
 
             If Not _workitem Is Nothing Then
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = _workitem.Items
-                If (objColl.Contains("SessionID")) Then
-                    sessionId = CType(objColl.Get("SessionID"), Guid)
+                If (_workitem.Items.Contains("SessionID")) Then
+                    sessionId = CType(_workitem.Items.Get("SessionID"), Guid)
                 End If
             End If
 
@@ -1636,10 +1614,8 @@ Public Class LorreNia
             End If
 
             If Not _workitem Is Nothing Then
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = _workitem.Items
-                If (objColl.Contains("SessionID")) Then
-                    sessionId = CType(objColl.Get("SessionID"), Guid)
+                If (_workitem.Items.Contains("SessionID")) Then
+                    sessionId = CType(_workitem.Items.Get("SessionID"), Guid)
                 End If
             End If
 
@@ -2378,10 +2354,8 @@ Public Class LorreNia
             Dim version As String = Application.ProductVersion
 
             If Not _workitem Is Nothing Then
-                Dim objColl As ManagedObjectCollection(Of Object)
-                objColl = _workitem.Items
-                If (objColl.Contains("SessionID")) Then
-                    sessionId = CType(objColl.Get("SessionID"), Guid)
+                If (_workitem.Items.Contains("SessionID")) Then
+                    sessionId = CType(_workitem.Items.Get("SessionID"), Guid)
                 End If
             End If
 
