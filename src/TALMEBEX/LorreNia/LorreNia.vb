@@ -840,7 +840,6 @@ Public Class LorreNia
 
         Try
             Dim sessionId As Guid
-            Dim version As String = Application.ProductVersion
             Dim isConnected As Byte
             If (_isConnected = True) Then
                 isConnected = 1
@@ -974,7 +973,6 @@ Public Class LorreNia
 
         Try
             Dim sessionId As Guid
-            Dim version As String = Application.ProductVersion
             Dim isConnected As Byte
             If (_isConnected = True) Then
                 isConnected = 1
@@ -1100,13 +1098,6 @@ Public Class LorreNia
 
         Try
             Dim sessionId As Guid
-            Dim version As String = Application.ProductVersion
-            Dim isConnected As Byte
-            If (_isConnected = True) Then
-                isConnected = 1
-            Else
-                isConnected = 2
-            End If
 
             If Not _workitem Is Nothing Then
                 If (_workitem.Items.Contains("SessionID")) Then
@@ -1218,7 +1209,6 @@ Public Class LorreNia
 
         Try
             Dim sessionId As Guid
-            Dim version As String = Application.ProductVersion
             Dim isConnected As Byte
             If (_isConnected = True) Then
                 isConnected = 1
@@ -1605,7 +1595,6 @@ Public Class LorreNia
 
         Try
             Dim sessionId As Guid
-            Dim version As String = Application.ProductVersion
             Dim isConnected As Byte
             If (_isConnected = True) Then
                 isConnected = 1
@@ -2351,7 +2340,6 @@ Public Class LorreNia
 
         Try
             Dim sessionId As Guid
-            Dim version As String = Application.ProductVersion
 
             If Not _workitem Is Nothing Then
                 If (_workitem.Items.Contains("SessionID")) Then
