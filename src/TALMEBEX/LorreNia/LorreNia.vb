@@ -138,9 +138,7 @@ Public Class LorreNia
     ''' any fault detail are not carried over.
     ''' </summary>
     Private Sub ReThrowException(ByVal ex As FaultException)
-        Dim newException As Exception
-        newException = New Exception(ex.Message, ex.InnerException)
-        Throw newException
+        Throw New Exception(ex.Message, ex.InnerException)
     End Sub
 
     ''' <summary>
@@ -172,9 +170,7 @@ Public Class LorreNia
             Throw newException
         Else
             ' Without detail, only the fault message and InnerException survive.
-            Dim newException As Exception
-            newException = New Exception(ex.Message, ex.InnerException)
-            Throw newException
+            Throw New Exception(ex.Message, ex.InnerException)
         End If
     End Sub
 
